@@ -1395,6 +1395,16 @@ Module Gestables
         Tbl_ReqAjtLie = TblResult
 
     End Function
+    '----------------------------------------------------
+    ' INVERSION DU FORMAT DE DATE
+    '   - Dat = la date au format JJ/MM/AAAA
+    ' Retourne AAAAMMJJ, dont l'ordre alphabétique est
+    ' celui des dates
+    '----------------------------------------------------
+    Private Function InvFrmDate(ByVal Dat As String) As String
+        InvFrmDate = Mid(Dat, 7, 4) & Mid(Dat, 4, 2) & Mid(Dat, 1, 2)
+
+    End Function
     '******************************************************************
     '     STATISTIQUES
     '******************************************************************
