@@ -89,6 +89,9 @@ Friend Class FenPrincipal
 
         ToolTip.SetToolTip(ListeNumeros, TxtMsg("IB_ListeNumeros"))
 
+        ' The table and the cells are made once: a second pass, after FenVersion, keeps the marks
+        ' found since the start and the cells laid out by DimFen.
+        If Phrase(0) Is Nothing Then
         'lecture du fichier des DingBats
         Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", False)
         ' EntDingBat keeps the file header so that FermeAppli can write it back with the table.
@@ -140,6 +143,7 @@ Friend Class FenPrincipal
                 ToolTip.SetToolTip(Lettres(I), TxtMsg("SelectLettre"))
             Next
         Next
+        End If
 
         'Remplissage de la liste des numéros d'anagrammes
         Init = False
@@ -300,8 +304,8 @@ Friend Class FenPrincipal
         Dim Num As Integer
         For Num = 0 To Tbl_DingBat.GetLength(1) - 1
             Tbl_DingBat(1, Num) = ""
-            ' Keeps only the four-character number, dropping the space and the mark.
-            ListeNumeros.Items(Num) = Mid(ListeNumeros.Items(Num).ToString, 1, 4)
+            ' Keeps the number and its space, dropping the mark, as Marquage and Comptage expect.
+            ListeNumeros.Items(Num) = Mid(ListeNumeros.Items(Num).ToString, 1, 5)
         Next
     End Sub
 
