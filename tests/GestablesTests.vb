@@ -21,6 +21,10 @@ Public Class GestablesTests
             Function(Lig) String.Join("|", Enumerable.Range(0, T.GetLength(0)).Select(Function(Col) T(Col, Lig)))).ToArray()
     End Function
 
+    Private Shared Function Colonne(ByVal T As String(,), ByVal Col As Integer) As String()
+        Return Enumerable.Range(0, T.GetLength(1)).Select(Function(Lig) T(Col, Lig)).ToArray()
+    End Function
+
     ReadOnly Personnes As String(,) = Table("1|Dupont|Jean|Paris", "2|Martin|Anne|Lyon", "4|Dupont|Paul|Lyon")
 
     <Fact> Public Sub Recherches_PremiereLigneTrouveeOuErreur()
@@ -68,17 +72,17 @@ Public Class GestablesTests
     <Fact> Public Sub Tri_NombresTexteEtDatesDansLesDeuxOrdres()
         Dim T As String(,) = Table("9|b|03/02/2024", "10|a|15/01/2023", "2|c|01/12/2023")
         Tbl_Tri(T, 0, Tbl_TriCro, Tbl_TriNbr)
-        Assert.Equal({"2", "9", "10"}, Lignes(T).Select(Function(L) L.Split("|"c)(0)))
+        Assert.Equal({"2", "9", "10"}, Colonne(T, 0))
         Tbl_Tri(T, 0, Tbl_TriDec, Tbl_TriNbr)
-        Assert.Equal({"10", "9", "2"}, Lignes(T).Select(Function(L) L.Split("|"c)(0)))
+        Assert.Equal({"10", "9", "2"}, Colonne(T, 0))
         Tbl_Tri(T, 1, Tbl_TriCro, Tbl_TriTxt)
         Assert.Equal({"10|a|15/01/2023", "9|b|03/02/2024", "2|c|01/12/2023"}, Lignes(T))
         Tbl_Tri(T, 1, Tbl_TriDec, Tbl_TriTxt)
-        Assert.Equal({"c", "b", "a"}, Lignes(T).Select(Function(L) L.Split("|"c)(1)))
+        Assert.Equal({"c", "b", "a"}, Colonne(T, 1))
         Tbl_Tri(T, 2, Tbl_TriCro, Tbl_TriDat)
-        Assert.Equal({"15/01/2023", "01/12/2023", "03/02/2024"}, Lignes(T).Select(Function(L) L.Split("|"c)(2)))
+        Assert.Equal({"15/01/2023", "01/12/2023", "03/02/2024"}, Colonne(T, 2))
         Tbl_Tri(T, 2, Tbl_TriDec, Tbl_TriDat)
-        Assert.Equal({"03/02/2024", "01/12/2023", "15/01/2023"}, Lignes(T).Select(Function(L) L.Split("|"c)(2)))
+        Assert.Equal({"03/02/2024", "01/12/2023", "15/01/2023"}, Colonne(T, 2))
     End Sub
 
     <Fact> Public Sub ClesLibres_ApresLaDerniereOuPremierTrou()
