@@ -624,6 +624,7 @@ Friend Class FenPrincipal
         '------------------------------------------------------------------
         If MsgBox(TxtMsg("SurRaz"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             RazDingbats()
+            Comptage()
         End If
     End Sub
 

@@ -142,6 +142,7 @@ Public Class FenPrincipalTests
         RepondModal(Sub() F.BtnRaz.PerformClick())
         Assert.Equal("", F.Tbl_DingBat(1, 5))
         Assert.Equal("0006 ", F.ListeNumeros.Items(5))
+        Assert.Equal("DorsaNia - 0 / 6 DingBats trouvés", F.Text)
         MontreLettres()
         Tape(F, "soleil")
         Assert.Equal("DorsaNia - 1 / 6 DingBats trouvés", F.Text)
