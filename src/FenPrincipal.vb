@@ -89,8 +89,8 @@ Friend Class FenPrincipal
 
         ToolTip.SetToolTip(ListeNumeros, TxtMsg("IB_ListeNumeros"))
 
-        ' The table and the cells are made once: a second pass, after FenVersion, keeps the marks
-        ' found since the start and the cells laid out by DimFen.
+        ' The table, the cells and the list are made once: a second pass, after FenVersion, keeps
+        ' the marks found since the start, the puzzle in play and the cells laid out by DimFen.
         If Phrase(0) Is Nothing Then
         'lecture du fichier des DingBats
         Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", False)
@@ -143,7 +143,6 @@ Friend Class FenPrincipal
                 ToolTip.SetToolTip(Lettres(I), TxtMsg("SelectLettre"))
             Next
         Next
-        End If
 
         'Remplissage de la liste des numéros d'anagrammes
         Init = False
@@ -158,6 +157,7 @@ Friend Class FenPrincipal
         ' With Init False, setting the text selects the item saved by FermeAppli and loads that
         ' puzzle through SelectedIndexChanged.
         ListeNumeros.Text = ListeNumeros.Items(LitInit("NumDing")).ToString
+        End If
         Comptage()
     End Sub
 
@@ -215,8 +215,8 @@ Friend Class FenPrincipal
             ' Steps to the next visible cell, wrapping at the last one. At least one cell must be
             ' visible or the loop never exits.
             CaseActive += 1
+            If CaseActive > CaseMax Then CaseActive = 0
             If Phrase(CaseActive).Visible Then Exit Do
-            If CaseActive = CaseMax Then CaseActive = 0
         Loop
         Phrase(CaseActive).BackColor = System.Drawing.ColorTranslator.FromOle(CouleurActif)
         '-- tests si la solution a été trouvée
@@ -428,7 +428,9 @@ Friend Class FenPrincipal
         '------------------------------------------------------------------
         '--      Affichage du DingBat numéro Num, placement des lettres et choix de la case à sélectionner
         '------------------------------------------------------------------
+        Dim Ancienne As Image = DingBat.Image                   'libère l'image précédente et son fichier
         DingBat.Image = Image.FromFile(DossImages & "/Ding" & Tbl_DingBat(0, Num) & ".jpg")
+        If Ancienne IsNot Nothing Then Ancienne.Dispose()
 
         PhraseTexte = Equilibrage(Tbl_DingBat(2, Num))             'phrase à trouver centrée
 
@@ -585,6 +587,7 @@ Friend Class FenPrincipal
         '--      Choisit au hasard une lettre dans le tableau à placer dans une case de la phrase
         '------------------------------------------------------------------
         Dim R As Integer
+        If TabLettres = "" Then Exit Sub                        'toutes les lettres sont placées
         ' With 5 letters, 4 * Rnd rounds to 0 through 4, and the two ends are half as likely as
         ' the others.
         R = CInt((TabLettres.Length - 1) * Rnd())
@@ -612,6 +615,7 @@ Friend Class FenPrincipal
                 Lettres(J).Text = " "                                   'affichage d'une case vide
                 Lettres(J).Visible = False
             Next
+            TabLettres = ""                                         'plus aucune lettre à placer
             BtnSolution.Enabled = False
             BtnAide.Enabled = False
             Marquage()

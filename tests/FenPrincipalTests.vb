@@ -86,6 +86,14 @@ Public Class FenPrincipalTests
         Declenche(Cellule(F, "Phrase36"), "DoubleClick", EventArgs.Empty)
         Assert.Equal(Space(34) & "___E__" & Space(35), Grille(F, "Phrase"))
         Assert.Equal("ILLOS" & Space(70), Grille(F, "Lettres"))
+        ' From the last cell, the next active cell is the first visible one.
+        F.Tbl_DingBat(2, 1) = "LE PETIT CHAT DE MA VOISINE EST UN VRAI PETIT ANTICONFORMISTE"
+        F.ListeNumeros.SelectedIndex = 1
+        MontreLettres()
+        Declenche(Cellule(F, "Phrase74"), "Click", EventArgs.Empty)
+        Tape(F, "e")
+        Assert.Equal("E", Cellule(F, "Phrase74").Text)
+        Assert.Equal(ColorTranslator.FromOle(8454143), Cellule(F, "Phrase1").BackColor)
     End Sub
 
     <Fact> Public Sub Trouve_AfficheTrouveMarqueEtCompte()
@@ -128,6 +136,11 @@ Public Class FenPrincipalTests
         Assert.Single(Placees)
         Assert.Equal("SOLEIL"(Placees(0)), Vue(Placees(0)))
         Assert.Equal(5, Grille(F, "Lettres").Trim().Length)
+        ' Every letter placed, in the wrong order: the hint has nothing left to give.
+        Tape(F, Grille(F, "Lettres").Trim())
+        Dim Placee As String = Grille(F, "Phrase")
+        F.BtnAide.PerformClick()
+        Assert.Equal(Placee, Grille(F, "Phrase"))
     End Sub
 
     <Fact> Public Sub Solution_ApresOuiPlaceLaPhraseEtMarque()
@@ -151,13 +164,15 @@ Public Class FenPrincipalTests
     <Fact> Public Sub APropos_OuvreFenVersionPuisLeJeuContinue()
         MontreLettres()
         Tape(F, "soleil")
+        F.ListeNumeros.SelectedIndex = 4
+        MontreLettres()
+        Tape(F, "u")
         Dim Fen As Form = RepondModal(Sub() F.BtnVersion.PerformClick())
         Assert.StartsWith("DorsaNia ", CType(Fen, FenVersion).LblVersion.Text)
         Assert.Equal("0001 *", F.ListeNumeros.Items(0))
         Assert.Equal(150, F.Controls.OfType(Of Label)().Count())
-        F.ListeNumeros.SelectedIndex = 4
-        MontreLettres()
-        Tape(F, "unarc-en-ciel")
+        Assert.Equal(4, F.ListeNumeros.SelectedIndex)
+        Tape(F, "narc-en-ciel")
         Assert.Equal("0005 *", F.ListeNumeros.Items(4))
         Assert.Equal("DorsaNia - 3 / 6 DingBats trouvés", F.Text)
     End Sub
