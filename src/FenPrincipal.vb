@@ -89,9 +89,10 @@ Friend Class FenPrincipal
 
         ToolTip.SetToolTip(ListeNumeros, TxtMsg("IB_ListeNumeros"))
 
-        ' The table, the cells and the list are made once: a second pass, after FenVersion, keeps
-        ' the marks found since the start, the puzzle in play and the cells laid out by DimFen.
-        If Phrase(0) Is Nothing Then
+        ' The table, the cells and the list are made once, while Init is still True: a second pass,
+        ' after FenVersion, keeps the marks found since the start, the puzzle in play and the cells
+        ' laid out by DimFen.
+        If Init = True Then
         'lecture du fichier des DingBats
         Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", False)
         ' EntDingBat keeps the file header so that FermeAppli can write it back with the table.
