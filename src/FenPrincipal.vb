@@ -94,10 +94,10 @@ Friend Class FenPrincipal
         ' laid out by DimFen.
         If Init = True Then
         'lecture du fichier des DingBats
-        Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", False)
+        Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", Tbl_Lecture)
         ' EntDingBat keeps the file header so that FermeAppli can write it back with the table.
         EntDingBat = Tbl_LitFich(Tbl_DingBat)
-        Tbl_FermeFich(False)
+        Tbl_FermeFich(Tbl_Lecture)
 
         'création des cases de la phrase
         Dim I As Integer, J As Integer, K As Integer
@@ -379,9 +379,9 @@ Friend Class FenPrincipal
         EcritInit("NumDing", ListeNumeros.SelectedIndex.ToString)
         SauvegardeParametresIni()
         '--      On réécrit le tableau de dingbats avec les marques "bon" mises
-        Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", True)
+        Tbl_OuvreFich(My.Application.Info.AssemblyName & ".dat", Tbl_Ecriture)
         Call Tbl_EcritFich(Tbl_DingBat, EntDingBat)
-        Tbl_FermeFich(True)
+        Tbl_FermeFich(Tbl_Ecriture)
         End
     End Sub
 
