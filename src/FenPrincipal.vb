@@ -284,7 +284,7 @@ Friend Class FenPrincipal
         For I = 0 To Tbl_DingBat.GetLength(1) - 1
             If Tbl_DingBat(1, I) = "*" Then Nbre = Nbre + 1
         Next
-        ' Once every puzzle is marked, all marks are cleared. BtnDingBat_Click probes for an
+        ' Once every puzzle is marked, all marks are cleared. BtnAleatoire_Click probes for an
         ' unmarked row and needs at least one.
         If Nbre = Tbl_DingBat.GetLength(1) Then RazDingbats()
         For I = 0 To CaseMax
@@ -385,7 +385,7 @@ Friend Class FenPrincipal
         End
     End Sub
 
-    Private Sub BtnDingBat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAleatoire.Click
+    Private Sub BtnAleatoire_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAleatoire.Click
         '------------------------------------------------------------------
         '--        Sélection au hasard d'un DingBat (s'il n'est pas marqué "Bon")
         '------------------------------------------------------------------
@@ -656,7 +656,7 @@ Friend Class FenPrincipal
         BtnLettres.Enabled = True
     End Sub
 
-    Private Sub GB_Lettres_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GB_Lettres.MouseDoubleClick
+    Private Sub GB_Lettres_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GB_Lettres.MouseDoubleClick
         MsgBox(DingBat.Width)
 
     End Sub
