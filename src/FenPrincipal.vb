@@ -320,9 +320,6 @@ Friend Class FenPrincipal
         '--                                          et on l'ajoute au tableau de lettres
         '------------------------------------------------------------------
 
-        Dim Index As Integer
-        Index = Mid(CType(eventSender, System.Windows.Forms.Label).Name, 7)
-
         If Phrase(CaseActive).Text <> " " Then
             '-- case sélectionnée = case qui contient une lettre à remettre dans le tableau de lettres
             TabLettres = TabLettres & Phrase(CaseActive).Text
