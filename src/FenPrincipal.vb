@@ -458,7 +458,7 @@ Friend Class FenPrincipal
     ''' in the five-row grid and pads the result to 75 characters.
     ''' </summary>
     Private Function Equilibrage(ByVal Ph As String) As String
-        Dim LongSouhaitee As Integer = 15                       'longueur de ligne = 15 colonnes
+        Dim LongSouhaitee As Integer = Largeur                  'longueur de ligne = 15 colonnes
 
         'décomposition de la phrase à mots dans un tableau
         Dim Tbl() As String
